@@ -68,7 +68,8 @@ Namespace Microsoft.Office.Tools
         End Sub
     End Class
 
-    Public Class CustomTaskPaneCollection
+    ' What the host keeps for an add-in; disposed when the add-in shuts down.
+    Public MustInherit Class HostItemCollection
         Inherits Component
 
         Public Sub BeginInit()
@@ -78,14 +79,12 @@ Namespace Microsoft.Office.Tools
         End Sub
     End Class
 
+    Public Class CustomTaskPaneCollection
+        Inherits HostItemCollection
+    End Class
+
     Public Class SmartTagCollection
-        Inherits Component
-
-        Public Sub BeginInit()
-        End Sub
-
-        Public Sub EndInit()
-        End Sub
+        Inherits HostItemCollection
     End Class
 
 End Namespace
