@@ -10,12 +10,10 @@ Public Module BLZServer
     Private ReadOnly Envelope As XNamespace = "http://schemas.xmlsoap.org/soap/envelope/"
     Private ReadOnly Blz As XNamespace = "http://thomas-bayer.com/blz/"
 
-    ' Usage: BLZServer.exe port
+    ' Usage: BLZServer.exe port; serves until the process is ended.
     Sub Main(ByVal args As String())
-        Using listener As HttpListener = Start(Integer.Parse(args(0)))
-            Console.WriteLine("BLZService: {0}", listener.Prefixes.First())
-            Console.ReadLine()
-        End Using
+        Console.WriteLine("BLZService: {0}", Start(Integer.Parse(args(0))).Prefixes.First())
+        Threading.Thread.Sleep(Threading.Timeout.Infinite)
     End Sub
 
     ' Listens at http://localhost:port/axis2/services/BLZService until the listener is closed.
