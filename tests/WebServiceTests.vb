@@ -1,7 +1,6 @@
 Imports System.Collections.Concurrent
 Imports System.Net
 Imports System.Reflection
-Imports System.Threading
 Imports System.Web.Services.Protocols
 Imports WebService.BLZ
 Imports Xunit
@@ -25,6 +24,13 @@ Public Class WebServiceTests
     Public Sub Dispose() Implements IDisposable.Dispose
         server.Close()
     End Sub
+
+    ' The next getBankCompleted, waited for ten seconds at most.
+    Private Function NextCompletion() As getBankCompletedEventArgs
+        Dim e As getBankCompletedEventArgs = Nothing
+        Assert.True(completed.TryTake(e, 10000))
+        Return e
+    End Function
 
     <Fact>
     Public Sub TheExampleLooksUpItsCodesAtTheAddressOfItsConfig()
@@ -50,10 +56,10 @@ Public Class WebServiceTests
     <Fact>
     Public Sub GetBankAsyncCompletesWithTheResultOrTheError()
         service.getBankAsync("10020890")
-        Dim e As getBankCompletedEventArgs = completed.Take()
+        Dim e As getBankCompletedEventArgs = NextCompletion()
         Assert.Equal("HYVEDEMM488", e.Result.bic)
         service.getBankAsync("12345678", "unknown")
-        e = completed.Take()
+        e = NextCompletion()
         Assert.Equal("unknown", e.UserState)
         Assert.IsType(Of SoapException)(e.Error)
         Assert.Throws(Of TargetInvocationException)(Function() e.Result)
@@ -63,7 +69,7 @@ Public Class WebServiceTests
     Public Sub CancelAsyncCancelsThePendingCall()
         service.getBankAsync("10020890", "call")
         service.CancelAsync("call")
-        Assert.True(completed.Take().Cancelled)
+        Assert.True(NextCompletion().Cancelled)
     End Sub
 
     <Fact>
